@@ -76,6 +76,7 @@ Public Class Plugin
 
     Public Function ReadURL(ByVal strLocation As String) As String
         Dim strResp As String
+        Dim siteresp As System.Net.WebResponse = Nothing
 
         'the URL to get and send to the devcie
         Try
@@ -87,7 +88,6 @@ Public Class Plugin
             sitereq = System.Net.WebRequest.Create(New Uri(strLocation))
 
             'make the request and get the response
-            Dim siteresp As System.Net.WebResponse
             siteresp = sitereq.GetResponse()
 
             'get a reader for the response
@@ -104,6 +104,9 @@ Public Class Plugin
             ' Every failure, from a bad address to a network error, yields an empty string.
             strResp = ""
 
+        Finally
+            ' A read that fails midway still releases the response and its connection.
+            If siteresp IsNot Nothing Then siteresp.Close()
         End Try
 
         Return strResp
