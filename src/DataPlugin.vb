@@ -54,8 +54,6 @@ Public Class Plugin
     End Property
 
     Public Overrides Sub RegisterData(ByVal ds As LcdStudio.CoreInterfaces.IDataService)
-        Dim ms As MySettings = CType(_settings, MySettings)
-
         'Register your variable with LCD Studio here.
         'The variable does not be serialized with your profile.
         ds.RegisterVariable(Me.Group, "TrueIP.IPAddress", "TrueIP\IPAddress")
