@@ -96,7 +96,6 @@ Public Class Plugin
             strResp = sr.ReadToEnd()
             sr.Close()
             s_in.Close()
-            siteresp.Close()
 
         Catch ex As Exception
             ' Every failure, from a bad address to a network error, yields an empty string.
